@@ -8,10 +8,10 @@ Namespace App.Authentication
     Class NetUseConnector
 
         ' methode de windows API => gestion de la connexion avec un login spécifique sans qu'il sapparece
-        Private Declare Unicode Function NetUseDel Lib "NetApi32.dll" (ByVal UncServerName As String,
+        Private Declare Unicode Function NetUseDel Lib "NetApi32.dll" (<MarshalAs(UnmanagedType.LPWStr)> ByVal UncServerName As String,
                   ByVal UseName As String, ByVal ForceCond As UInteger) As UInteger
 
-        Private Declare Unicode Function NetUseAdd Lib "NetApi32.dll" (ByVal UncServerName As String,
+        Private Declare Unicode Function NetUseAdd Lib "NetApi32.dll" (<MarshalAs(UnmanagedType.LPWStr)> ByVal UncServerName As String,
                   ByVal Level As UInteger, ByRef Buf As UseInfo, ByRef ParmError As UInteger) As UInteger
 
         Private Const USE_NOFORCE As UInteger = 0

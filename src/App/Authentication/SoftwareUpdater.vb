@@ -45,7 +45,7 @@ Namespace App.Authentication
                 If IO.File.Exists(strLocalEXE) Then IO.File.Delete(strLocalEXE)
 
                 'Verifier si il y a une MAJ (visuaiser la MAJ disponible sur le serveur ftp) - si oui on dwl
-                DowloadFileFTP(StringTable.UpdateFtpFolder() & IO.Path.GetFileName(strLocalEXE), StringTable.FtpUserName(), StringTable.FtpPassword(), strLocalEXE)
+                DowloadFileFTP(_strLogin & IO.Path.GetFileName(strLocalEXE), _srtIdentifiant, _strPassword, strLocalEXE)
 
                 'Si l'EXE existe
                 If IO.File.Exists(strLocalEXE) Then

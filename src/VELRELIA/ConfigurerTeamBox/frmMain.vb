@@ -2279,7 +2279,7 @@ Public Class frmMain
             Dim d As New AfficherBoutonInstallDepuisBoxCallback(AddressOf AfficherBoutonInstallDepuisBOX)
 
             'Appel vers le thread de l'interface graphique
-            Me.Invoke(d, New Object() {bVisible, sVersion})
+            InstallTurboSelfButton.Invoke(d, New Object() {bVisible, sVersion})
 
         Else
 
