@@ -11,6 +11,11 @@ Namespace App.Authentication
             Install
         End Enum
 
+        ''' <summary>
+        ''' Port sur lequel les boîtiers écoutent
+        ''' </summary>
+        Public Const Port As Integer = 50210
+
         Private Const m_constSeparateur As Char = ChrW(10)
 
         Public ReadOnly Property Type As PacketType

@@ -7,11 +7,6 @@ Namespace App.Authentication
     ''' </summary>
     Class UdpMessenger
 
-        ''' <summary>
-        ''' Port sur lequel les boîtiers écoutent
-        ''' </summary>
-        Public Const DevicePort As Integer = 50210
-
         Delegate Sub MessageReceivedHandler(ByVal sender As Object, ByVal e As MessageReceivedEventArgs)
 
         Private ReadOnly _client As UdpClient
@@ -49,7 +44,7 @@ Namespace App.Authentication
 
         Private Sub Envoyer(ByVal paquet As Packet, ByVal sAdresse As String)
             Dim data As Byte() = paquet.ToBytes()
-            _client.Send(data, data.Length, New IPEndPoint(IPAddress.Parse(sAdresse), DevicePort))
+            _client.Send(data, data.Length, New IPEndPoint(IPAddress.Parse(sAdresse), Packet.Port))
         End Sub
 
         Private Sub Signaler(ByVal e As MessageReceivedEventArgs)
