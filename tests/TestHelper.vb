@@ -9,8 +9,11 @@ Imports VELRELIA.ConfigurerTeamBox
 ''' </summary>
 Module TestHelper
 
+    ''' <summary>The name the program gives itself (Application.ProductName in its own code).</summary>
+    Public ReadOnly ProductName As String = GetType(frmMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product
+
     ''' <summary>The settings file that frmMain reads and writes beside the running program.</summary>
-    Public ReadOnly SettingsFile As String = Path.Combine(Application.StartupPath, GetType(frmMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product)
+    Public ReadOnly SettingsFile As String = Path.Combine(Application.StartupPath, ProductName)
 
     ''' <summary>The USB key: a folder at the root whose path is two characters long, three with \ added.</summary>
     Public Const KeyFolder As String = "/k"
@@ -89,7 +92,6 @@ Class DialogAnswerer
             Dim buttons As List(Of Button) = dialog.Controls.OfType(Of Button)().ToList()
             Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
             Dialogs.Add(If(message Is Nothing, dialog.Text, CStr(message.GetValue(dialog))))
-            Console.WriteLine("DIALOG " & Dialogs.Last())
             Dim wanted As String = If(_answers.Count > 0, _answers.Dequeue(), "OK")
             buttons.First(Function(b) b.Text = wanted).PerformClick()
         Next

@@ -453,7 +453,7 @@ Namespace App.Text
             Return NameOf(FI)
         End Function
         Function fJ() As String
-            Return "^((25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])\.){3}(25[0-5]|2[0-4][0-9]|1[0-9]{2}|[1-9]?[0-9])$"
+            Return "^((25[0-5]|2[0-4][0-9]|[01]?[0-9]?[0-9])\.){3}(25[0-5]|2[0-4][0-9]|[01]?[0-9]?[0-9])$"
         End Function
         Function FK() As String
             Return NameOf(FK)
