@@ -83,28 +83,26 @@ Public Class UdpTests
         End Using
     End Sub
 
+    ''' <summary>Sends the typed settings to the device at this address, confirming both questions.</summary>
+    Private Function SendTheSettingsTo(ByVal f As frmMain, ByVal address As String) As DialogAnswerer
+        SelectDevice(f, address)
+        Dim answers As New DialogAnswerer("Yes", "Yes")
+        f.ApplyConfigButton.PerformClick()
+        Assert.Equal(0, f.RaspiList.Items.Count)
+        Return answers
+    End Function
+
     <Fact>
-    Public Sub SendingTheSettings_DeliversTheFourTypedValues_AndAHandledAnswerStartsANewScan()
+    Public Sub SendingTheSettings_DeliversTheFourTypedValues_AHandledAnswerRescans_ARefusalShowsTheError()
         Using f As frmMain = ScannedWindow()
             TypeNetwork(f, "127.0.0.20", "255.255.255.0", "127.0.0.1", "127.0.0.53")
-            SelectDevice(f, "127.0.0.2")
-            Using answers As New DialogAnswerer("Yes", "Yes")
-                f.ApplyConfigButton.PerformClick()
-                Assert.Equal(0, f.RaspiList.Items.Count)
+            Using answers As DialogAnswerer = SendTheSettingsTo(f, "127.0.0.2")
                 Assert.True(WaitFor(Function() _devices.Output("127.0.0.2").Contains("Install: 127.0.0.20 255.255.255.0 127.0.0.1 127.0.0.53")))
                 Assert.True(WaitFor(Function() f.RaspiList.Items.Count = 2))
                 Assert.Equal(2, answers.Dialogs.Count)
             End Using
-        End Using
-    End Sub
 
-    <Fact>
-    Public Sub SendingTheSettings_ToADeviceThatRefusesThem_ShowsTheError()
-        Using f As frmMain = ScannedWindow()
-            TypeNetwork(f, "127.0.0.20", "255.255.255.0", "127.0.0.1", "127.0.0.53")
-            SelectDevice(f, "127.0.0.3")
-            Using answers As New DialogAnswerer("Yes", "Yes")
-                f.ApplyConfigButton.PerformClick()
+            Using answers As DialogAnswerer = SendTheSettingsTo(f, "127.0.0.3")
                 Assert.True(WaitFor(Function() answers.Dialogs.Count = 3))
                 Assert.Equal(StringTable.Gx(), answers.Dialogs(2))
                 Assert.Equal(0, f.RaspiList.Items.Count)
