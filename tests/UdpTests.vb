@@ -83,6 +83,22 @@ Public Class UdpTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Detect_WhenTheScanCannotBeSent_ShowsTheError()
+        Dim settings As Global.My.MySettings = Global.My.MySettings.Default
+        Dim broadcast As Object = settings("BroadcastAddress")
+        settings("BroadcastAddress") = "no address"
+        Try
+            Using f As frmMain = OpenWindow(), answers As New DialogAnswerer()
+                f.DetectButton.PerformClick()
+                Assert.Equal({StringTable.GX()}, answers.Dialogs)
+                Assert.Equal(0, f.RaspiList.Items.Count)
+            End Using
+        Finally
+            settings("BroadcastAddress") = broadcast
+        End Try
+    End Sub
+
     ''' <summary>Sends the typed settings to the device at this address, confirming both questions.</summary>
     Private Function SendTheSettingsTo(ByVal f As frmMain, ByVal address As String) As DialogAnswerer
         SelectDevice(f, address)
