@@ -74,11 +74,11 @@ Public Class FormTests
     Public Sub InputCheck_RefusesAWrongFieldWithItsMessageAndPassesAGoodSet()
         Using f As frmMain = OpenWindow(), answers As New DialogAnswerer()
             TypeNetwork(f, "127.0.0.10", "255.255.255.0", "127.0.0.1", "127.0.0.53")
-            Assert.True(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+            Assert.True(InputAccepted(f))
             Assert.Empty(answers.Dialogs)
 
             TypeAddress(f, f.MaskBox, "255.255.256.0")
-            Assert.False(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+            Assert.False(InputAccepted(f))
             Assert.Equal({StringTable.fc()}, answers.Dialogs)
         End Using
     End Sub
@@ -91,21 +91,21 @@ Public Class FormTests
 
             f.DhcpOption.Checked = True
             Using answers As New DialogAnswerer()
-                Assert.True(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+                Assert.True(InputAccepted(f))
                 Assert.Empty(answers.Dialogs)
             End Using
 
             f.TeamBoxV3Option.Checked = True
             f.StaticOption.Checked = True
             Using answers As New DialogAnswerer("No", "Yes")
-                Assert.False(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
-                Assert.True(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+                Assert.False(InputAccepted(f))
+                Assert.True(InputAccepted(f))
                 Assert.Equal({StringTable.fd() & StringTable.fe(), StringTable.fd() & StringTable.fe()}, answers.Dialogs)
             End Using
 
             f.RaspberryOption.Checked = True
             Using answers As New DialogAnswerer()
-                Assert.False(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+                Assert.False(InputAccepted(f))
                 Assert.Equal({StringTable.fd() & StringTable.fE()}, answers.Dialogs)
             End Using
         End Using
@@ -116,11 +116,11 @@ Public Class FormTests
         Using f As frmMain = OpenWindow(), answers As New DialogAnswerer()
             TypeNetwork(f, "127.0.0.10", "255.255.255.0", "127.0.0.1", "127.0.0.53")
             f.DomainNameBox.Text = "bad_domain!"
-            Assert.False(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+            Assert.False(InputAccepted(f))
             f.DomainNameBox.Text = "site.example"
-            Assert.True(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+            Assert.True(InputAccepted(f))
             f.ProxyBox.Text = "proxy.example"
-            Assert.False(CBool(CallPrivate(f, "verifierSaisieDonneesReseau")))
+            Assert.False(InputAccepted(f))
             Assert.Equal({StringTable.fg(), StringTable.fh()}, answers.Dialogs)
         End Using
     End Sub

@@ -28,9 +28,12 @@ Module TestHelper
     End Function
 
     Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args As Object()) As Object
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim type As Type = If(TypeOf target Is Type, DirectCast(target, Type), target.GetType())
-        Return type.GetMethod(name, flags).Invoke(If(TypeOf target Is Type, Nothing, target), args)
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
+    End Function
+
+    ''' <summary>Runs the window's check of the typed network settings.</summary>
+    Function InputAccepted(ByVal f As frmMain) As Boolean
+        Return CBool(CallPrivate(f, "verifierSaisieDonneesReseau"))
     End Function
 
     ''' <summary>Types an address into a masked box as the program shows it.</summary>
