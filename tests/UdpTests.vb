@@ -99,6 +99,16 @@ Public Class UdpTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Detect_ListsEachAddressOnce_WhateverTheOrderOfTheAnswers()
+        Using f As frmMain = OpenWindow()
+            For Each address As String In {"127.0.0.3", "127.0.0.2", "127.0.0.3", "127.0.0.2"}
+                CallPrivate(f, "TraiterMessageRecu", Nothing, New App.Authentication.MessageReceivedEventArgs(App.Authentication.Packet.PacketType.Scan, address, Nothing, False))
+            Next
+            Assert.Equal({"127.0.0.2", "127.0.0.3"}, f.RaspiList.Items.Cast(Of ListViewItem)().Select(Function(item) item.Text).OrderBy(Function(text) text))
+        End Using
+    End Sub
+
     ''' <summary>Sends the typed settings to the device at this address, confirming both questions.</summary>
     Private Function SendTheSettingsTo(ByVal f As frmMain, ByVal address As String) As DialogAnswerer
         SelectDevice(f, address)

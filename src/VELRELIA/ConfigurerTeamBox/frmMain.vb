@@ -2264,7 +2264,7 @@ Public Class frmMain
             RaspiList.Items.Add(myNewItem)
 
             'Clé pour la recherche de doublons
-            RaspiList.Items(RaspiList.Items.Count - 1).Name = sIpTeambox
+            myNewItem.Name = sIpTeambox
 
         End If
 
