@@ -179,6 +179,23 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub PreparingTheKey_ForLikaWithoutTheNetworkOption_RemovesTheNetworkFile()
+        Dim network As String = Path.Combine(KeyFolder, StringTable.Cp(), StringTable.CQ())
+        Directory.CreateDirectory(Path.GetDirectoryName(network))
+        File.WriteAllText(network, "earlier key")
+        Using f As frmMain = OpenWindow()
+            f.LikaOption.Checked = True
+            f.NetworkCheckBox.Checked = False
+            TypeNetwork(f, "127.0.0.10", "255.255.255.0", "127.0.0.1", "127.0.0.53")
+            f.UsbFolderDialog.SelectedPath = KeyFolder
+            Using answers As New DialogAnswerer("Yes", "OK")
+                f.PrepareUsbButton.PerformClick()
+            End Using
+        End Using
+        Assert.False(File.Exists(network))
+    End Sub
+
+    <Fact>
     Public Sub PreparingTheKey_WritesNothingWhenNotConfirmed()
         Directory.CreateDirectory(KeyFolder)
         Using f As frmMain = OpenWindow()

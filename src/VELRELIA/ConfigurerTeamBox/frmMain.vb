@@ -1100,7 +1100,7 @@ Public Class frmMain
                 Directory.CreateDirectory(sRepertoireConfig)
             End If
 
-            If Not LikaPi4Option.Checked OrElse Not LikaOption.Checked OrElse (LikaOption.Checked AndAlso NetworkCheckBox.Checked OrElse LikaPi4Option.Checked AndAlso NetworkCheckBox.Checked) Then
+            If Not LikaPi4Option.Checked AndAlso Not LikaOption.Checked OrElse (LikaOption.Checked AndAlso NetworkCheckBox.Checked OrElse LikaPi4Option.Checked AndAlso NetworkCheckBox.Checked) Then
                 File.WriteAllText(Path.Combine(sRepertoireConfig, StringTable.CQ()), sContenu)
             ElseIf LikaPi4Option.Checked AndAlso Not NetworkCheckBox.Checked OrElse LikaOption.Checked AndAlso Not NetworkCheckBox.Checked Then
                 If File.Exists(Path.Combine(sRepertoireConfig, StringTable.CQ())) Then
