@@ -1109,6 +1109,7 @@ Public Class frmMain
             End If
 
         Catch ex As Exception
+            Throw
         End Try
 
         Return bRetour
