@@ -836,15 +836,14 @@ Public Class frmMain
         If estIpCorrecteSTBox(sIp) AndAlso TeamBoxV4Option.Checked Then
 
             ' Only one check runs at a time: a request made while the previous thread is still
-            ' alive is dropped, not queued. The running check reads the address box when it
-            ' starts.
+            ' alive is dropped, not queued. The running check is handed the address read here.
             If m_thrThreadVerificationPresenceTeamboxEnCours Is Nothing OrElse m_thrThreadVerificationPresenceTeamboxEnCours.ThreadState = Threading.ThreadState.Stopped Then
 
                 'Lancement du thread de détection des versions installées 
                 m_thrThreadVerificationPresenceTeamboxEnCours = New Threading.Thread(AddressOf VerifierPresenceVersionsSurTeambox)
                 ' IsBackground is not set, so this is a foreground thread. A ping or share
                 ' connection still in progress keeps the process alive after the form closes.
-                m_thrThreadVerificationPresenceTeamboxEnCours.Start()
+                m_thrThreadVerificationPresenceTeamboxEnCours.Start(sIp)
 
             End If
 
@@ -2327,7 +2326,7 @@ Public Class frmMain
     ''' Recherche de la version installée sur la TeamBox (thread)
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub VerifierPresenceVersionsSurTeambox()
+    Private Sub VerifierPresenceVersionsSurTeambox(ByVal sIpSaisie As Object)
 
         Dim bVisible As Boolean = False
         Dim sVersion As String = StringTable.l()
@@ -2336,7 +2335,7 @@ Public Class frmMain
 
         Try
 
-            sIp = formatage_DecimalSeparator(IpAddressBox.Text)
+            sIp = CStr(sIpSaisie)
             If estIpCorrecteSTBox(sIp) Then
 
                 If Not My.Computer.Network.Ping(sIp) Then
