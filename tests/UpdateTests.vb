@@ -6,7 +6,7 @@ Imports App.Authentication
 Imports App.Text
 
 ''' <summary>
-''' The update from the FTP server, served here by pyftpdlib, and its installation step, which runs
+''' The update from the FTP server over TLS, served here by pyftpdlib, and its installation step, which runs
 ''' through the shell object stand-in compiled into the program.
 ''' </summary>
 Public Class UpdateTests
@@ -17,16 +17,31 @@ Public Class UpdateTests
         Return CStr(GetType(SoftwareUpdater).GetField(name, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
     End Function
 
+    ''' <summary>
+    ''' pyftpdlib's TLS handler, which refuses any command before TLS is set up on the control and
+    ''' the data connection. Arguments: certificate, key, login, password, folder, port.
+    ''' </summary>
+    Private Const TlsServer As String = "import sys; from pyftpdlib import authorizers, handlers, servers; h = handlers.TLS_FTPHandler; " &
+        "h.certfile, h.keyfile, h.tls_control_required, h.tls_data_required = sys.argv[1], sys.argv[2], True, True; " &
+        "h.authorizer = authorizers.DummyAuthorizer(); h.authorizer.add_user(sys.argv[3], sys.argv[4], sys.argv[5]); " &
+        "servers.FTPServer(('127.0.0.1', int(sys.argv[6])), h).serve_forever()"
+
     <Fact>
-    Public Sub Download_FetchesTheUpdateFromTheFtpServerIntoTheTemporaryFolder()
+    Public Sub Download_FetchesTheUpdateOverTlsIntoTheTemporaryFolder()
         Dim folder As New Uri(Constant("_strLogin"))
         Dim root As String = Path.Combine(Path.GetTempPath(), "ftp-root")
         Dim served As String = Path.Combine(root, folder.AbsolutePath.Trim("/"c))
         Directory.CreateDirectory(served)
         File.WriteAllText(Path.Combine(served, Path.GetFileName(_update)), "new build")
         If File.Exists(_update) Then File.Delete(_update)
+        ' A certificate for 127.0.0.1, trusted in Mono's user store (tests/run.sh gives the run a store of its own).
+        Dim certificate As String = Path.Combine(Path.GetTempPath(), "ftp.pem")
+        Dim key As String = Path.Combine(Path.GetTempPath(), "ftp.key")
+        Dim request As String = String.Format("req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=127.0.0.1 -addext subjectAltName=IP:127.0.0.1 -keyout ""{0}"" -out ""{1}""", key, certificate)
+        Process.Start(New ProcessStartInfo("openssl", request) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Process.Start("cert-sync", String.Format("--quiet --user ""{0}""", certificate)).WaitForExit()
 
-        Dim args As String = String.Format("-m pyftpdlib -i 127.0.0.1 -p 2121 -d ""{0}"" -u ""{1}"" -P ""{2}""", root, Constant("_srtIdentifiant"), Constant("_strPassword"))
+        Dim args As String = String.Format("-c ""{0}"" ""{1}"" ""{2}"" ""{3}"" ""{4}"" ""{5}"" 2121", TlsServer, certificate, key, Constant("_srtIdentifiant"), Constant("_strPassword"), root)
         Using server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
             Try
                 Assert.True(WaitFor(Function() Listening(2121)))

@@ -14,5 +14,7 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 export LANG=fr_FR.UTF-8 MONO_IOMAP=all LD_LIBRARY_PATH="$PWD/stubs/bin" PATH="$PWD/stubs:$PATH"
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# A trust store of its own for Mono, where the update test puts its FTP server's certificate.
+export XDG_CONFIG_HOME="$(mktemp -d)"
 cd tests/bin/Debug/net48
 mono "$runner" Tests.dll -noshadow

@@ -118,6 +118,7 @@ Namespace App.Authentication
                 request.UseBinary = True
                 request.UsePassive = True
                 request.KeepAlive = False
+                request.EnableSsl = True
 
 
                 Using response As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
