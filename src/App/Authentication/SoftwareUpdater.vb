@@ -133,6 +133,7 @@ Namespace App.Authentication
 
             Catch ex As Exception
                 Console.WriteLine(StringTable.DownloadErrorPrefix() + ex.Message)
+                If IO.File.Exists(dossLoc) Then IO.File.Delete(dossLoc)
 
             End Try
 
