@@ -28,7 +28,7 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub Download_FetchesTheUpdateOverTlsIntoTheTemporaryFolder()
-        Dim folder As New Uri(Constant("_strLogin"))
+        Dim folder As New Uri(Constant("_strDossierFtp"))
         Dim root As String = Path.Combine(Path.GetTempPath(), "ftp-root")
         Dim served As String = Path.Combine(root, folder.AbsolutePath.Trim("/"c))
         Directory.CreateDirectory(served)
@@ -41,12 +41,12 @@ Public Class UpdateTests
         Process.Start(New ProcessStartInfo("openssl", request) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
         Process.Start("cert-sync", String.Format("--quiet --user ""{0}""", certificate)).WaitForExit()
 
-        Dim args As String = String.Format("-c ""{0}"" ""{1}"" ""{2}"" ""{3}"" ""{4}"" ""{5}"" 2121", TlsServer, certificate, key, Constant("_srtIdentifiant"), Constant("_strPassword"), root)
+        Dim args As String = String.Format("-c ""{0}"" ""{1}"" ""{2}"" ""{3}"" ""{4}"" ""{5}"" 2121", TlsServer, certificate, key, Constant("_strIdentifiant"), Constant("_strPassword"), root)
         Using server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
             Try
                 Assert.True(WaitFor(Function() Listening(2121)))
                 Dim url As String = New UriBuilder(folder) With {.Host = "127.0.0.1", .Port = 2121}.Uri.AbsoluteUri & Path.GetFileName(_update)
-                CallPrivate(New SoftwareUpdater(), "DowloadFileFTP", url, Constant("_srtIdentifiant"), Constant("_strPassword"), _update)
+                CallPrivate(New SoftwareUpdater(), "DowloadFileFTP", url, Constant("_strIdentifiant"), Constant("_strPassword"), _update)
                 Assert.Equal("new build", File.ReadAllText(_update))
             Finally
                 server.Kill()

@@ -15,8 +15,8 @@ Namespace App.Authentication
         ' Déclaration des variables
         ' ------------------------------------------------------------------------------------------------------
         'Déclaration des variables pour la connexion internet
-        Const _strLogin As String = "ftp://ftp.softdepot.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/MajLogiciels/"
-        Const _srtIdentifiant As String = "svcaccount"
+        Const _strDossierFtp As String = "ftp://ftp.softdepot.example/DOWNLOADS_NE_JAMAIS_SUPPRIMER/MajLogiciels/"
+        Const _strIdentifiant As String = "svcaccount"
 
         Const _strPassword As String = "<FTP_PASSWORD>"
 
@@ -45,7 +45,7 @@ Namespace App.Authentication
                 If IO.File.Exists(strLocalEXE) Then IO.File.Delete(strLocalEXE)
 
                 'Verifier si il y a une MAJ (visuaiser la MAJ disponible sur le serveur ftp) - si oui on dwl
-                DowloadFileFTP(_strLogin & IO.Path.GetFileName(strLocalEXE), _srtIdentifiant, _strPassword, strLocalEXE)
+                DowloadFileFTP(_strDossierFtp & IO.Path.GetFileName(strLocalEXE), _strIdentifiant, _strPassword, strLocalEXE)
 
                 'Si l'EXE existe
                 If IO.File.Exists(strLocalEXE) Then
@@ -76,26 +76,26 @@ Namespace App.Authentication
         ''' </summary>
         ''' <param name="strLocalEXE"></param>
         Private Sub InstallMAJfromFTP(ByVal strLocalEXE As String)
-            Dim strFilePatch As String = IO.Path.Combine(IO.Path.GetTempPath(), StringTable.BatchFilePrefix() + Application.ProductName + StringTable.BatchFileSuffix())
+            Dim strFichierBatch As String = IO.Path.Combine(IO.Path.GetTempPath(), StringTable.BatchFilePrefix() + Application.ProductName + StringTable.BatchFileSuffix())
 
             'on supprime le fichier batc (si il nexiste pas pas d'erreu, c'est bien de vérf)
-            If IO.File.Exists(strFilePatch) Then IO.File.Delete(strFilePatch)
-            Dim strmLog As New StreamWriter(strFilePatch)
-            strmLog.WriteLine(StringTable.BatchFirstLine())
-            strmLog.WriteLine(StringTable.BatchSecondLine())
-            strmLog.WriteLine(StringTable.BatchWaitLine())
-            strmLog.WriteLine(StringTable.BatchTimeoutLine())
-            strmLog.WriteLine(StringTable.BatchWaitLine())
+            If IO.File.Exists(strFichierBatch) Then IO.File.Delete(strFichierBatch)
+            Dim strmBatch As New StreamWriter(strFichierBatch)
+            strmBatch.WriteLine(StringTable.BatchFirstLine())
+            strmBatch.WriteLine(StringTable.BatchSecondLine())
+            strmBatch.WriteLine(StringTable.BatchWaitLine())
+            strmBatch.WriteLine(StringTable.BatchTimeoutLine())
+            strmBatch.WriteLine(StringTable.BatchWaitLine())
 
-            strmLog.WriteLine(StringTable.CopyCommandStart() + strLocalEXE + StringTable.CopyCommandTarget() + Application.StartupPath + StringTable.CopyCommandEnd())
-            strmLog.WriteLine("CLS")
-            strmLog.WriteLine("")
-            strmLog.WriteLine(StringTable.BatchWaitLine())
+            strmBatch.WriteLine(StringTable.CopyCommandStart() + strLocalEXE + StringTable.CopyCommandTarget() + Application.StartupPath + StringTable.CopyCommandEnd())
+            strmBatch.WriteLine("CLS")
+            strmBatch.WriteLine("")
+            strmBatch.WriteLine(StringTable.BatchWaitLine())
 
-            strmLog.WriteLine(StringTable.RestartCommandStart() + Application.StartupPath + StringTable.RestartCommandMiddle() + Application.ProductName + StringTable.RestartCommandEnd())
-            strmLog.Flush()
-            strmLog.Close()
-            CreateObject(StringTable.ShellObjectName()).Run(StringTable.Quote() + strFilePatch + StringTable.Quote())
+            strmBatch.WriteLine(StringTable.RestartCommandStart() + Application.StartupPath + StringTable.RestartCommandMiddle() + Application.ProductName + StringTable.RestartCommandEnd())
+            strmBatch.Flush()
+            strmBatch.Close()
+            CreateObject(StringTable.ShellObjectName()).Run(StringTable.Quote() + strFichierBatch + StringTable.Quote())
 
 
             Application.Exit()
@@ -103,8 +103,8 @@ Namespace App.Authentication
         ''' <summary>
         ''' Download un fichier via le FTP 
         ''' </summary>
-        ''' <param name="dossLoc">dossier local pour la copie du fichier FTP</param>
-        Private Sub DowloadFileFTP(ByVal sourceFTP As String, ByVal strIdentifiant As String, ByVal strPassword As String, ByVal dossLoc As String)
+        ''' <param name="strFichierLocal">fichier local où copier le fichier FTP</param>
+        Private Sub DowloadFileFTP(ByVal sourceFTP As String, ByVal strIdentifiant As String, ByVal strPassword As String, ByVal strFichierLocal As String)
 
             Try
 
@@ -123,7 +123,7 @@ Namespace App.Authentication
 
                 Using response As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
                     Using responseStream As Stream = response.GetResponseStream()
-                        Using fileStream As New FileStream(dossLoc, FileMode.Create)
+                        Using fileStream As New FileStream(strFichierLocal, FileMode.Create)
                             responseStream.CopyTo(fileStream)
 
                         End Using
@@ -133,7 +133,7 @@ Namespace App.Authentication
 
             Catch ex As Exception
                 Console.WriteLine(StringTable.DownloadErrorPrefix() + ex.Message)
-                If IO.File.Exists(dossLoc) Then IO.File.Delete(dossLoc)
+                If IO.File.Exists(strFichierLocal) Then IO.File.Delete(strFichierLocal)
 
             End Try
 
