@@ -24,20 +24,20 @@ Namespace App.Authentication
                 Return _dataFTP
             End Get
         End Property
-        Public ReadOnly Property UserName As String
+        Public ReadOnly Property Systeme As String
             Get
                 Return _systeme
             End Get
         End Property
 
 
-        Public ReadOnly Property Password As String
+        Public ReadOnly Property Login As String
             Get
                 Return _login
             End Get
         End Property
 
-        Public ReadOnly Property Path As String
+        Public ReadOnly Property Password As String
             Get
                 Return _password
             End Get
