@@ -1171,12 +1171,12 @@ Public Class frmMain
     ''' <summary>
     ''' Convertit un masque en notation CIDR
     ''' </summary>
-    ''' <param name="Ip"></param>
+    ''' <param name="sMasque"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function IpToCIDR(ByVal Ip As String) As Integer
+    Public Function IpToCIDR(ByVal sMasque As String) As Integer
 
-        Dim octets As Byte() = IPAddress.Parse(Ip).GetAddressBytes()
+        Dim octets As Byte() = IPAddress.Parse(sMasque).GetAddressBytes()
         Dim lMasque As Long = 0
         Dim lBit As Long
         Dim iCidr As Integer
